@@ -42,4 +42,14 @@ Public Class OpenWindowTests
             Assert.Equal(New Date(2026, 3, 31), frm.dateto.Value.Date)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Close_ClosesWindow()
+        SetSharedValues()
+        Dim frm As New GLCashPos()
+        frm.Show()
+        frm.cmdExt.PerformClick()
+        Assert.False(frm.Visible)
+        Assert.True(frm.IsDisposed)
+    End Sub
 End Class
