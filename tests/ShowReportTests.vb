@@ -82,4 +82,19 @@ Public Class ShowReportTests
         ' Closing = opening + receipts - payments: 6400 + 1200.5 - 1750.6 and 16600 + 5500 - 0.
         Assert.Equal({"5,850", "22,100", "27,950"}, After(texts, "Closing Balances", 3))
     End Sub
+
+    ' A range that can't be saved is passed over, and the report is still built.
+    <Fact>
+    Public Sub Show_UnsavableRangeStillBuildsReport()
+        Dim dir = OpenWindowTests.SetSharedValues()
+        MakeBooks(dir, Rows)
+        Directory.Delete(Path.Combine(dir, "parameters"))
+        Using frm As New GLCashPos()
+            frm.Show()
+            frm.datefm.Value = New Date(2026, 3, 1)
+            frm.cmdShowReport.PerformClick()
+            Assert.True(frm.cmdPrnt.Enabled)
+        End Using
+        Assert.Equal({"6,400", "16,600", "23,000"}, After(PdfStrings(dir), "OPENING", 3))
+    End Sub
 End Class
