@@ -9,6 +9,7 @@ Public Class GLCashPos
     Dim mQuery As String, sErrMessage As String
     Dim AlowAdd As Boolean, AlowEdt As Boolean, AlowDel As Boolean, AlowPrnt As Boolean
     Dim dtTable As DataTable
+    Dim xlsText As New System.Text.StringBuilder
     ''' <summary>
     ''' Enter in a TextBox, ComboBox or DateTimePicker moves focus to the next control, as Tab does,
     ''' and the key goes no further. The match is on the exact type name, so controls derived from
@@ -104,8 +105,10 @@ Public Class GLCashPos
         Dim d1 As iTextSharp.text.Document
         Dim dfont As iTextSharp.text.Font
         Me.Cursor = Cursors.WaitCursor
-        ' The previous report is cleared from the viewer before the new one is built.
+        ' The previous report is cleared from the viewer, and from what XLS exports, before the new
+        ' one is built.
         WebBrowser1.Navigate("about:blank")
+        xlsText.Clear()
         fName = SaveFileDialog1.FileName
         ' An earlier file with the same timestamped name is removed so FileMode.Create starts from
         ' an empty file.
@@ -294,7 +297,7 @@ Public Class GLCashPos
             pdfCell.HorizontalAlignment = Element.ALIGN_RIGHT : pdfTable.AddCell(pdfCell)
             pdfCell = New PdfPCell(New Phrase(dsRec.Rows(rCnt).Item("vochtype") & dsRec.Rows(rCnt).Item("vochno"), FontFactory.GetFont("Courier", 7)))
             pdfCell.HorizontalAlignment = Element.ALIGN_LEFT : pdfTable.AddCell(pdfCell)
-            pdfCell = New PdfPCell(New Phrase(dsRec.Rows(rCnt).Item("remarks"), FontFactory.GetFont("Courier", 7)))
+            pdfCell = New PdfPCell(New Phrase(dsRec.Rows(rCnt).Item("remarks") & "", FontFactory.GetFont("Courier", 7)))
             pdfCell.HorizontalAlignment = Element.ALIGN_LEFT : pdfTable.AddCell(pdfCell)
             Dim mAccCode As String = "", mAmnt As Double = 0
             mAccCode = ""
@@ -423,7 +426,7 @@ Public Class GLCashPos
             pdfCell.HorizontalAlignment = Element.ALIGN_RIGHT : pdfTable.AddCell(pdfCell)
             pdfCell = New PdfPCell(New Phrase(dsPay.Rows(rCnt).Item("vochtype") & dsPay.Rows(rCnt).Item("vochno"), FontFactory.GetFont("Courier", 7)))
             pdfCell.HorizontalAlignment = Element.ALIGN_LEFT : pdfTable.AddCell(pdfCell)
-            pdfCell = New PdfPCell(New Phrase(dsPay.Rows(rCnt).Item("remarks"), FontFactory.GetFont("Courier", 7)))
+            pdfCell = New PdfPCell(New Phrase(dsPay.Rows(rCnt).Item("remarks") & "", FontFactory.GetFont("Courier", 7)))
             pdfCell.HorizontalAlignment = Element.ALIGN_LEFT : pdfTable.AddCell(pdfCell)
             Dim mAccCode As String = "", mAmnt As Double = 0
             mAccCode = ""
@@ -557,6 +560,16 @@ Public Class GLCashPos
         Next
         pdfCell = New PdfPCell(New Phrase(Format(ovTot, "#,#00"), FontFactory.GetFont("Courier", 7)))
         pdfCell.HorizontalAlignment = Element.ALIGN_RIGHT : pdfTable.AddCell(pdfCell)
+        ' XLS exports the same rows as an HTML table, which Excel opens.
+        xlsText.Append("<table border=1>")
+        For Each pdfRow As PdfPRow In pdfTable.Rows
+            xlsText.Append("<tr>")
+            For Each pdfCell In pdfRow.GetCells()
+                If pdfCell IsNot Nothing Then xlsText.Append("<td colspan=" & pdfCell.Colspan & ">" & System.Net.WebUtility.HtmlEncode(pdfCell.Phrase.Content) & "</td>")
+            Next
+            xlsText.Append("</tr>")
+        Next
+        xlsText.Append("</table>")
 
         Using fsTemp As New System.IO.FileStream(tmpfName, System.IO.FileMode.Create)
             ' Both writers are attached to d1 before Open, so the one table is written to fName
@@ -607,9 +620,9 @@ Public Class GLCashPos
         If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             Try
                 Me.Cursor = Cursors.WaitCursor
-                ' The last argument is append = True. If the chosen file already exists, the text
-                ' is added to its end rather than replacing it.
-                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, WebBrowser1.DocumentText, True)
+                ' The report shown last, as an HTML table, replaces the chosen file, as the dialog's
+                ' overwrite prompt says. Before any report it is empty.
+                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, xlsText.ToString(), False)
                 Me.Cursor = Cursors.Default
                 If System.IO.File.Exists(SaveFileDialog1.FileName) Then
                     MsgBox(SaveFileDialog1.FileName + " created successfully!")

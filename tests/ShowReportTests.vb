@@ -7,7 +7,7 @@ Public Class ShowReportTests
     ' Branch 1 books for the range 01-Mar-2026 to 31-Mar-2026: cash 1001 and bank 1002 (ctrldetl 2)
     ' and income 4001, with postings before, on the from-date, inside and after the range, a
     ' cancelled one, one of branch 2, a transfer between the two accounts and two HMREC lines on
-    ' one day.
+    ' one day; a receipt and a payment have no remarks.
     Private Const Rows As String =
         "insert into glaccts values (1,1001,'Cash In Hand','CASH',2,5000,0),(1,1002,'City Bank','BANKS',2,20000,0)," &
         "(1,4001,'Sales','INCOME',2,0,0),(2,1001,'Cash In Hand','CASH',2,999,0);" &
@@ -15,8 +15,8 @@ Public Class ShowReportTests
         "(1,'CP','2','2026-02-20',1002,'C',-1,3000,'Feb rent',0)," &
         "(1,'CR','3','2026-03-01',1001,'D',1,700,'Sales on from-date',0)," &
         "(1,'CR','3','2026-03-01',4001,'C',-1,700,'Sales on from-date',0)," &
-        "(1,'CP','4','2026-03-15',1001,'C',-1,250.6,'Stationery',0)," &
-        "(1,'BR','5','2026-03-20',1002,'D',1,4000,'Customer cheque',0)," &
+        "(1,'CP','4','2026-03-15',1001,'C',-1,250.6,null,0)," &
+        "(1,'BR','5','2026-03-20',1002,'D',1,4000,null,0)," &
         "(1,'CP','6','2026-04-02',1001,'C',-1,100,'After range',0)," &
         "(1,'CR','7','2026-03-10',1001,'D',1,900,'Cancelled',1)," &
         "(2,'CR','8','2026-03-10',1001,'D',1,555,'Other branch',0);" &
@@ -74,10 +74,10 @@ Public Class ShowReportTests
         Assert.Equal({"1", "CR3", "Sales on from-date", "700", "0", "700",
                       "2", "HMRECReceipts", "Daily takings", "501", "0", "501",
                       "3", "TR10", "Cash deposited", "0", "1,500", "1,500",
-                      "4", "BR5", "Customer cheque", "0", "4,000", "4,000"}, After(texts, "RECEIPTS", 24))
+                      "4", "BR5", "0", "4,000", "4,000"}, After(texts, "RECEIPTS", 23))
         Assert.Equal({"1,201", "5,500", "6,701"}, After(texts, "Total Receipts", 3))
         Assert.Equal({"01", "TR10", "Cash deposited", "1,500", "0", "1,500",
-                      "02", "CP4", "Stationery", "251", "0", "251"}, After(texts, "PAYMENTS", 12))
+                      "02", "CP4", "251", "0", "251"}, After(texts, "PAYMENTS", 11))
         Assert.Equal({"1,751", "00", "1,751"}, After(texts, "Total Payments", 3))
         ' Closing = opening + receipts - payments: 6400 + 1200.5 - 1750.6 and 16600 + 5500 - 0.
         Assert.Equal({"5,850", "22,100", "27,950"}, After(texts, "Closing Balances", 3))

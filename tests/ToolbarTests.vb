@@ -28,27 +28,35 @@ Public Class ToolbarTests
         End Using
     End Sub
 
-    ' XLS: the save dialog, accepted on its offered name in the current folder, writes the viewer's
-    ' document text (empty in Mono's WebBrowser) to that file, then says that it was created.
+    ' XLS after Show: the save dialog, accepted on its offered name in the test's folder, where that
+    ' file exists, and its prompt to overwrite it, accepted too; the report's rows as an HTML table
+    ' then replace the file, and a message says that it was created. (Each dialog is accepted after
+    ' the tick returns, so the timer goes on ticking in the dialog's own loop.)
     <Fact>
-    Public Sub Xls_WritesChosenFileAndSaysSo()
+    Public Sub Xls_ReplacesChosenFileWithReportAndSaysSo()
         Dim dir = OpenWindowTests.SetSharedValues()
-        Environment.CurrentDirectory = dir
+        ShowReportTests.MakeBooks(dir, "")
+        File.WriteAllText(Path.Combine(dir, "Excel1.xls"), "old")
         Dim shown As New List(Of String)
         Using frm As New GLCashPos()
             frm.Show()
+            frm.cmdShowReport.PerformClick()
             Dim accept As New Timer With {.Interval = 200}
             AddHandler accept.Tick, Sub()
-                                        Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f IsNot frm)
+                                        Dim dialog = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f IsNot frm)
                                         If dialog Is Nothing Then Exit Sub
                                         shown.Add(dialog.GetType().Name)
-                                        dialog.AcceptButton.PerformClick()
+                                        ' The full path, as Mono's dialog opens in the folder it last saved to.
+                                        dialog.Controls.OfType(Of ComboBox).Where(Function(c) c.Text = "Excel1.xls").ToList().ForEach(Sub(c) c.Text = Path.Combine(dir, c.Text))
+                                        frm.BeginInvoke(New Action(AddressOf dialog.AcceptButton.PerformClick))
                                     End Sub
             accept.Start()
             frm.cmdXLS.PerformClick()
             accept.Stop()
         End Using
-        Assert.Equal({"DialogForm", "MessageBoxForm"}, shown)
-        Assert.True(File.Exists(Path.Combine(dir, "Excel1.xls")))
+        Assert.Equal({"DialogForm", "MessageBoxForm", "MessageBoxForm"}, shown)
+        Dim xls = File.ReadAllText(Path.Combine(dir, "Excel1.xls"))
+        Assert.StartsWith("<table border=1><tr><td colspan=4>Test Co</td></tr>", xls)
+        Assert.Contains("<tr><td colspan=1></td><td colspan=1></td><td colspan=1>Closing Balances</td><td colspan=1>00</td></tr></table>", xls)
     End Sub
 End Class
