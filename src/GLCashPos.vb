@@ -38,7 +38,7 @@ Public Class GLCashPos
         End Select
     End Function
 
-    Private Sub GLTranlist_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GLCashPos_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Load work runs only once per instance, even if the Load event is raised again.
         If ActiInit > 0 Then Exit Sub
         ActiInit = 1
@@ -596,7 +596,7 @@ Public Class GLCashPos
         End If
     End Sub
 
-    Private Sub GLTranlist_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+    Private Sub GLCashPos_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
         ' The cursor is reset on dispose in case the form closes while the report is being built.
         Me.Cursor = Cursors.Default
     End Sub
