@@ -20,7 +20,7 @@ Public Class GLCashPos
         Dim keyPressed As System.Windows.Forms.Keys = CType(msg.WParam.ToInt32, System.Windows.Forms.Keys)
         Select Case keyPressed
             Case Keys.Enter
-                Dim ctrlname As String = Me.ActiveControl.GetType().Name.Trim().ToString().ToUpper()
+                Dim ctrlname As String = Me.ActiveControl.GetType().Name.ToUpper()
                 If ctrlname = "TextBox".ToUpper() Then
                     SendKeys.Send("{tab}")
                     Return True
@@ -50,7 +50,7 @@ Public Class GLCashPos
         ' If the module DLL is not found in sComponentPath, the version part of the caption stays
         ' empty.
         If System.IO.File.Exists(sComponentPath + "\" + sModname) Then
-            Dim versionInfo As Object = FileVersionInfo.GetVersionInfo(sComponentPath + "\" + sModname)
+            Dim versionInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(sComponentPath + "\" + sModname)
             sVersion = versionInfo.FileVersion.ToString()
         End If
         Me.Text = sMenudesc + " @ " + sCompName + " (" + sUserId + ") Ver. " + sVersion
@@ -83,11 +83,11 @@ Public Class GLCashPos
         ' Saving the chosen range lets the next Load start with the same dates. A failed write is
         ' ignored and the report is still built.
         On Error Resume Next
-        System.IO.File.WriteAllText(sStartupPath & "\parameters\datefm.txt", Format(CDate(mdatefm), sDtQuery))
-        System.IO.File.WriteAllText(sStartupPath & "\parameters\dateto.txt", Format(CDate(mdateto), sDtQuery))
+        System.IO.File.WriteAllText(sStartupPath & "\parameters\datefm.txt", Format(mdatefm, sDtQuery))
+        System.IO.File.WriteAllText(sStartupPath & "\parameters\dateto.txt", Format(mdateto, sDtQuery))
         On Error GoTo 0
         misErrors = Nothing
-        If CType(misErrors, VariantType) > 0 Then
+        If misErrors > 0 Then
             Exit Sub
         End If
         Dim fs As System.IO.FileStream
